@@ -26,6 +26,8 @@ Public Class Form1Tests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         form.Dispose()
+        ' Lets the stand-in started at load finish writing into the folder.
+        Opened(1)
         Directory.Delete(folder, True)
     End Sub
 
@@ -124,6 +126,7 @@ Public Class Form1Tests
 
             Dim exited = program.WaitForExit(10000)
             If Not exited Then program.Kill()
+            Opened(2)
             Assert.True(exited)
             Assert.Equal(0, program.ExitCode)
         End Using
