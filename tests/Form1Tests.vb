@@ -1,8 +1,3 @@
-Imports System.IO
-Imports System.Reflection
-Imports System.Windows.Forms
-Imports Xunit
-
 ''' <summary>
 ''' Runs Form1 as the program does, in a new current folder, with the Notepad stand-in of stubs/
 ''' on PATH and told to record each path it is handed in opened.txt instead of opening an editor.
