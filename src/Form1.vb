@@ -11,6 +11,16 @@ Public Class Form1
     ''' </summary>
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
 
+        ' The readers need IPlist.txt with at least one line
+        If Not System.IO.File.Exists("IPlist.txt") OrElse System.IO.File.ReadAllLines("IPlist.txt").Length = 0 Then
+            MsgBox("IPlist.txt is missing or empty. Fill it in with Edit source file...", MsgBoxStyle.Exclamation, "Warning")
+            Exit Sub
+        End If
+
+        ' Disable generate button, so a click queued during the run cannot start a second run.
+        ' Clearing the name at the end keeps it disabled until a new name is typed.
+        Button1.Enabled = False
+
         ' Use IP list
         If rbIPNumber.Checked = True Then
             ReadIPList()
@@ -72,8 +82,8 @@ Public Class Form1
                 End If
                 strXMLBuilder = strXMLBuilder & "+%22" & sReadLine
                 strXMLBuilder = strXMLBuilder & "%22+%29+%29+%28+eq+"
-                ' Lets the form repaint during long lists. It also lets queued clicks run while
-                ' the query is half built.
+                ' Lets the form repaint during long lists. It also lets queued clicks on the other
+                ' buttons run while the query is half built.
                 System.Windows.Forms.Application.DoEvents()
             End While
             ' Example for lines a and b, URL-decoded: ( where ( or ( eq IPV6 ( ipv6 "a" ) ) ( eq

@@ -74,6 +74,34 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub GenerateWithoutAListWarnsAndWritesNothing()
+        form.txtQueryName.Text = "q3"
+
+        Dim box = CloseMessageBox(AddressOf form.Button1.PerformClick)
+
+        Assert.Equal("Warning: IPlist.txt is missing or empty. Fill it in with Edit source file...", box)
+        Assert.False(File.Exists("q3.xml"))
+    End Sub
+
+    <Fact>
+    Public Sub GenerateIgnoresAClickWhileTheListIsRead()
+        File.WriteAllLines("IPlist.txt", Enumerable.Range(1, 200).Select(Function(i) "10.0.0." & i))
+        form.txtQueryName.Text = "q4"
+        Using click As New Timer With {.Interval = 1}
+            AddHandler click.Tick,
+                Sub()
+                    click.Stop()
+                    form.Button1.PerformClick()
+                End Sub
+            click.Start()
+            CloseMessageBox(AddressOf form.Button1.PerformClick)
+        End Using
+
+        Assert.Equal({"q4.xml"}, Directory.GetFiles(".", "*.xml").Select(AddressOf Path.GetFileName))
+        Assert.Contains("%2210.0.0.200%22", File.ReadAllText("q4.xml"))
+    End Sub
+
+    <Fact>
     Public Sub GenerateIsEnabledOnlyWhileANameIsTyped()
         Assert.False(form.Button1.Enabled)
         form.txtQueryName.Text = "q"
