@@ -266,7 +266,8 @@ Public Class Form1
 
         ' Shell below is called with Wait set to False, so it returns at once and the form stays
         ' usable while Notepad is open.
-        stAppName = ("C:\" & strPath & "\NOTEPAD.EXE" & " " & ExtPath)
+        ' Notepad is taken from the Windows folder itself, whatever drive it is on.
+        stAppName = (Environment.GetFolderPath(Environment.SpecialFolder.Windows) & "\NOTEPAD.EXE" & " " & ExtPath)
 
         ' Starts Notepad.exe
         stAppName = Shell(stAppName, AppWinStyle.NormalFocus, False)
