@@ -60,7 +60,7 @@ Public Class Form1
         ' Creates the XML
         strXMLBuilder = "<queries>" & vbLf & _
                         "<query>" & vbLf & _
-                        "<name language=""sv"">" & txtQueryName.Text & "</name>" & vbLf & _
+                        "<name language=""sv"">" & System.Security.SecurityElement.Escape(txtQueryName.Text) & "</name>" & vbLf & _
                         "<description language=""sv""></description>" & vbLf & _
                         "<property name=""target"">EPOLeafNode</property>" & vbLf & _
                         "<property name=""tableURI"">query:table?orion.table.columns=EPOLeafNode.LastUpdate%3AEPOLeafNode.NodeName&amp;orion.table.order.by=EPOLeafNode.LastUpdate%3AEPOLeafNode.NodeName&amp;orion.table.order=az" & vbLf & _
@@ -80,7 +80,7 @@ Public Class Form1
                 If iLine = intLines Then
                     Exit While
                 End If
-                strXMLBuilder = strXMLBuilder & "+%22" & sReadLine
+                strXMLBuilder = strXMLBuilder & "+%22" & System.Net.WebUtility.UrlEncode(sReadLine)
                 strXMLBuilder = strXMLBuilder & "%22+%29+%29+%28+eq+"
                 ' Lets the form repaint during long lists. It also lets queued clicks on the other
                 ' buttons run while the query is half built.
@@ -88,7 +88,7 @@ Public Class Form1
             End While
             ' Example for lines a and b, URL-decoded: ( where ( or ( eq IPV6 ( ipv6 "a" ) ) ( eq
             ' IPV6 ( ipv6 "b" ) ) ) ). The four closers end ipv6, eq, or and where.
-            strXMLBuilder = strXMLBuilder & "+%22" & sReadLine
+            strXMLBuilder = strXMLBuilder & "+%22" & System.Net.WebUtility.UrlEncode(sReadLine)
             strXMLBuilder = strXMLBuilder & "%22+%29+%29+%29+%29</property>" & vbLf & _
                                            "<property name=""summaryURI"">query:summary?orion.sum.query=false&amp;orion.query.type=table.table</property>" & vbLf & _
                                            "</query>" & vbLf & _
@@ -123,7 +123,7 @@ Public Class Form1
         ' Creates the XML
         strXMLBuilder = "<queries>" & vbLf & _
                         "<query>" & vbLf & _
-                        "<name language=""sv"">" & txtQueryName.Text & "</name>" & vbLf & _
+                        "<name language=""sv"">" & System.Security.SecurityElement.Escape(txtQueryName.Text) & "</name>" & vbLf & _
                         "<description language=""sv""></description>" & vbLf & _
                         "<property name=""target"">EPOLeafNode</property>" & vbLf & _
                         "<property name=""tableURI"">query:table?orion.table.columns=EPOLeafNode.LastUpdate%3AEPOLeafNode.NodeName&amp;orion.table.order.by=EPOLeafNode.LastUpdate%3AEPOLeafNode.NodeName&amp;orion.table.order=az" & vbLf & _
@@ -140,11 +140,11 @@ Public Class Form1
                     Exit While
                 End If
 
-                strXMLBuilder = strXMLBuilder & "+%22" & sReadLine
+                strXMLBuilder = strXMLBuilder & "+%22" & System.Net.WebUtility.UrlEncode(sReadLine)
                 strXMLBuilder = strXMLBuilder & "%22+%29+%28+eq+"
                 System.Windows.Forms.Application.DoEvents()
             End While
-            strXMLBuilder = strXMLBuilder & "+%22" & sReadLine
+            strXMLBuilder = strXMLBuilder & "+%22" & System.Net.WebUtility.UrlEncode(sReadLine)
             ' This has one closer fewer than the IP list because the name is not wrapped in an
             ' ipv6 term. The three closers end eq, or and where.
             strXMLBuilder = strXMLBuilder & "%22+%29+%29+%29</property>" & vbLf & _
@@ -179,7 +179,7 @@ Public Class Form1
         ' Creates the XML
         strXMLBuilder = "<queries>" & vbLf & _
                         "<query>" & vbLf & _
-                        "<name language=""sv"">" & txtQueryName.Text & "</name>" & vbLf & _
+                        "<name language=""sv"">" & System.Security.SecurityElement.Escape(txtQueryName.Text) & "</name>" & vbLf & _
                         "<description language=""sv""></description>" & vbLf & _
                         "<property name=""target"">EPOLeafNode</property>" & vbLf & _
                         "<property name=""tableURI"">query:table?orion.table.columns=EPOLeafNode.LastUpdate%3AEPOLeafNode.NodeName&amp;orion.table.order.by=EPOLeafNode.LastUpdate%3AEPOLeafNode.NodeName&amp;orion.table.order=az" & vbLf & _
@@ -196,13 +196,13 @@ Public Class Form1
                     Exit While
                 End If
 
-                strXMLBuilder = strXMLBuilder & "+%22" & sReadLine
+                strXMLBuilder = strXMLBuilder & "+%22" & System.Net.WebUtility.UrlEncode(sReadLine)
                 ' contains matches any user name that includes the listed text, unlike the eq used
                 ' for IPs and system names.
                 strXMLBuilder = strXMLBuilder & "%22+%29+%28+contains+"
                 System.Windows.Forms.Application.DoEvents()
             End While
-            strXMLBuilder = strXMLBuilder & "+%22" & sReadLine
+            strXMLBuilder = strXMLBuilder & "+%22" & System.Net.WebUtility.UrlEncode(sReadLine)
             strXMLBuilder = strXMLBuilder & "%22+%29+%29+%29</property>" & vbLf & _
                                            "<property name=""summaryURI"">query:summary?orion.sum.query=false&amp;orion.query.type=table.table</property>" & vbLf & _
                                            "</query>" & vbLf & _

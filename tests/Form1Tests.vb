@@ -54,9 +54,9 @@ Public Class Form1Tests
     End Function
 
     <Theory>
-    <InlineData("rbIPNumber", "eq+EPOComputerProperties.IPV6+%28+ipv6+%2210.0.0.1%22+%29+%29+%28+eq+EPOComputerProperties.IPV6+%28+ipv6+%22fe80::2%22+%29+%29+%29+%29<")>
-    <InlineData("rbSystemName", "eq+EPOLeafNode.NodeName+%2210.0.0.1%22+%29+%28+eq+EPOLeafNode.NodeName+%22fe80::2%22+%29+%29+%29<")>
-    <InlineData("rbUserID", "contains+EPOComputerProperties.UserName+%2210.0.0.1%22+%29+%28+contains+EPOComputerProperties.UserName+%22fe80::2%22+%29+%29+%29<")>
+    <InlineData("rbIPNumber", "eq+EPOComputerProperties.IPV6+%28+ipv6+%2210.0.0.1%22+%29+%29+%28+eq+EPOComputerProperties.IPV6+%28+ipv6+%22fe80%3A%3A2%22+%29+%29+%29+%29<")>
+    <InlineData("rbSystemName", "eq+EPOLeafNode.NodeName+%2210.0.0.1%22+%29+%28+eq+EPOLeafNode.NodeName+%22fe80%3A%3A2%22+%29+%29+%29<")>
+    <InlineData("rbUserID", "contains+EPOComputerProperties.UserName+%2210.0.0.1%22+%29+%28+contains+EPOComputerProperties.UserName+%22fe80%3A%3A2%22+%29+%29+%29<")>
     Public Sub GenerateWritesAClauseForEveryLineOfTheList(kind As String, clauses As String)
         File.WriteAllLines("IPlist.txt", {"10.0.0.1", "fe80::2"})
         CType(form.Controls.Find(kind, True)(0), RadioButton).Checked = True
