@@ -221,8 +221,7 @@ Public Class Form1
         ' The file is written to the current directory under the query name. A file of the same
         ' name is overwritten.
         Dim FileName As String = txtQueryName.Text & ".xml"
-        Dim myFile As String = FileName
-        Dim objWriter As New System.IO.StreamWriter(myFile)
+        Dim objWriter As New System.IO.StreamWriter(FileName)
         objWriter.WriteLine(strXMLBuilder) ' Writes the string
         objWriter.Close()
         objWriter = Nothing
@@ -278,8 +277,7 @@ Public Class Form1
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        Dim AppPath As String = CurDir()
-        ExtPath = AppPath & "\" & "IPlist.txt"
+        ExtPath = CurDir() & "\" & "IPlist.txt"
         EditItem()
     End Sub
 
@@ -292,8 +290,7 @@ Public Class Form1
         rbIPNumber.Focus()
 
         ' First time the user has to edit the list file, autostart notepad
-        Dim AppPath As String = CurDir()
-        ExtPath = AppPath & "\" & "IPlist.txt"
+        ExtPath = CurDir() & "\" & "IPlist.txt"
 
         '' Disable generate button
         Button1.Enabled = False
