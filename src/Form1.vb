@@ -46,8 +46,8 @@ Public Class Form1
     Private Sub ReadIPList()
         Dim strFileName As String = "IPlist.txt"
         Dim fileText = System.IO.File.ReadAllLines(strFileName)
-        Dim intLines As String = 0
-        Dim iLine As String = 0
+        Dim intLines As Integer = 0
+        Dim iLine As Integer = 0
         Dim sReadLine As String = Nothing
         Dim SReader As System.IO.StreamReader = Nothing
         Try
@@ -109,8 +109,8 @@ Public Class Form1
     Private Sub ReadSystemNameList()
         Dim strFileName As String = "IPlist.txt"
         Dim fileText = System.IO.File.ReadAllLines(strFileName)
-        Dim intLines As String = 0
-        Dim iLine As String = 0
+        Dim intLines As Integer = 0
+        Dim iLine As Integer = 0
         Dim sReadLine As String = Nothing
         Dim SReader As System.IO.StreamReader = Nothing
         Try
@@ -165,8 +165,8 @@ Public Class Form1
     Private Sub ReadUserList()
         Dim strFileName As String = "IPlist.txt"
         Dim fileText = System.IO.File.ReadAllLines(strFileName)
-        Dim intLines As String = 0
-        Dim iLine As String = 0
+        Dim intLines As Integer = 0
+        Dim iLine As Integer = 0
         Dim sReadLine As String = Nothing
         Dim SReader As System.IO.StreamReader = Nothing
         Try
