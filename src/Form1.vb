@@ -311,8 +311,6 @@ Public Class Form1
         stAppName = Nothing
         ExtPath = Nothing
         strLength = Nothing
-        stAppName = Nothing
-        ExtPath = Nothing
         End
     End Sub
 
