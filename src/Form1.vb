@@ -327,7 +327,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub txtQueryName_TextChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtQueryName.TextChanged
+    Private Sub txtQueryName_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtQueryName.TextChanged
         '' Disable generate button
         If txtQueryName.Text = "" Then
             Button1.Enabled = False
