@@ -247,21 +247,8 @@ Public Class Form1
     ''' cleared after launch.
     ''' </summary>
     Private Sub EditItem()
-        Dim strPath As String = Nothing
-
         ' Defines the path
         stAppName = ("C:\WINNT\NOTEPAD.EXE" & " " & ExtPath)
-
-        ' Win NT/2000
-        If System.IO.Directory.Exists("C:\WINNT") Then
-            strPath = "WINNT"
-        End If
-
-        ' Win XP and later
-        If System.IO.Directory.Exists("C:\WINDOWS") Then
-            ' This is checked after WINNT, so WINDOWS wins when both folders exist.
-            strPath = "WINDOWS"
-        End If
 
         ' Shell below is called with Wait set to False, so it returns at once and the form stays
         ' usable while Notepad is open.
